@@ -724,13 +724,13 @@ ErrPrc:
                             blnGyo001 = False
                             ' A description starting with 税込 goes to slots 3 and 7. One starting
                             ' with 消費税 goes to slot 5. Anything else goes to slots 2 and 9.
-                            If Left(gudtShiDen.strTeki, 2) = "税込" Then
+                            If Microsoft.VisualBasic.Left(gudtShiDen.strTeki, 2) = "税込" Then
                                 gdblTmp(3) = gdblTmp(3) + dblHasu1
                                 blnGyo001 = True
                                 gdblTmp(7) = gdblTmp(7) + dblHasu2
                                 blnGyo001 = True
                             End If
-                            If Left(gudtShiDen.strTeki, 3) = "消費税" Then
+                            If Microsoft.VisualBasic.Left(gudtShiDen.strTeki, 3) = "消費税" Then
                                 gdblTmp(5) = gdblTmp(5) + dblHasu1
                                 blnGyo001 = True
                             End If

@@ -1,0 +1,154 @@
+Imports System.Reflection
+Imports System.Threading
+
+' Drives the program's forms as a user would: the program's UI thread, keys typed into the focused
+' field, message boxes answered, record files made for a test.
+Module Ui
+
+    Public ReadOnly Messages As New List(Of String)
+    Private ReadOnly Lock As New Object
+    Private menu As frmMenu01
+
+    ' Runs the body on one STA thread at a time, after frmStart01 has started the program there.
+    Public Sub OnUi(body As Action(Of frmMenu01))
+        SyncLock Lock
+            Dim failure As Exception = Nothing
+            Dim thread As New Thread(
+                Sub()
+                    Try
+                        Messages.Clear()
+                        Global.WindowsApplication1.My.MyProject.Forms.frmStart01.Show()
+                        Pump()
+                        menu = Global.WindowsApplication1.My.MyProject.Forms.frmMenu01
+                        body(menu)
+                    Catch ex As Exception
+                        failure = ex
+                    Finally
+                        For Each f In Application.OpenForms.Cast(Of Form).ToList()
+                            f.Close()
+                        Next
+                    End Try
+                End Sub)
+            thread.SetApartmentState(ApartmentState.STA)
+            thread.Start()
+            If Not thread.Join(120000) Then Throw New TimeoutException("UI thread")
+            If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+        End SyncLock
+    End Sub
+
+    Public Function Folder() As String
+        Return IO.Path.GetDirectoryName(GetType(frmStart01).Assembly.Location) & "/"
+    End Function
+
+    Public Sub Pump(Optional ms As Integer = 300)
+        Dim sw = Stopwatch.StartNew()
+        Do While sw.ElapsedMilliseconds < ms
+            Application.DoEvents()
+            Thread.Sleep(10)
+        Loop
+    End Sub
+
+    ' Opens a screen from the menu with its button and runs the script while it is shown.
+    Public Sub Screen(button As Button, script As Action)
+        Dim failure As Exception = Nothing
+        Dim timer As New Windows.Forms.Timer With {.Interval = 300}
+        AddHandler timer.Tick,
+            Sub()
+                timer.Stop()
+                Try
+                    script()
+                Catch ex As Exception
+                    failure = ex
+                End Try
+                For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList()
+                    f.Close()
+                Next
+            End Sub
+        timer.Start()
+        button.PerformClick()
+        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+    End Sub
+
+    Public Sub Keys(keys As String)
+        SendKeys.SendWait(keys)
+        Pump()
+    End Sub
+
+    ' Focuses the field, types the text and presses Enter.
+    Public Sub Type(box As TextBox, text As String)
+        box.Focus()
+        Pump(100)
+        box.Text = text
+        Keys("{ENTER}")
+    End Sub
+
+    ' Answers each message box that opens from now on, noting its text in Messages.
+    Public Sub Answer(result As DialogResult)
+        Dim timer As New Windows.Forms.Timer With {.Interval = 200}
+        AddHandler timer.Tick,
+            Sub()
+                For Each f In Application.OpenForms.Cast(Of Form).ToList()
+                    If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
+                        Messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)))
+                        f.DialogResult = result
+                    End If
+                Next
+            End Sub
+        timer.Start()
+    End Sub
+
+    Public Sub Supplier(rec As Integer, code As String, name As String, sime As String, kin1 As Double, Optional tax As Integer = 0, Optional kin2 As Double = 0)
+        gudtSTokui.strCode = code
+        gudtSTokui.strName = name & "株式会社"
+        gudtSTokui.strNa = name
+        gudtSTokui.strSime = sime
+        gudtSTokui.strSyukin = "10"
+        gudtSTokui.dblKin1 = kin1
+        gudtSTokui.dblKin2 = kin2
+        gudtSTokui.intTax = tax
+        FileOpen(20, Folder() & "STokui.dat", OpenMode.Random, , , Len(gudtSTokui))
+        FilePut(20, gudtSTokui, rec)
+        FileClose(20)
+    End Sub
+
+    ' Appends a slip to ShiDen.<ext>; a negative intSyo makes it a payment of dblUtanka.
+    Public Sub Slip(ext As String, tokui As Integer, seikyu As Integer, hi As Integer, teki As String, suryo As Single, tanka As Double, Optional syo As Integer = 1, Optional gyo As Short = 1, Optional denRec As Integer = 0)
+        Dim udt As New utpShiDen With {.intTokui = tokui, .intSeikyu = seikyu, .intHi1 = hi, .intHi2 = hi, .intHi3 = hi, .intSyo = syo, .strTeki = teki, .sngSuryo = suryo, .dblUtanka = tanka, .srtGyoNo = gyo, .intDenRec = denRec}
+        FileOpen(20, Folder() & "ShiDen." & ext, OpenMode.Random, , , Len(udt))
+        FilePut(20, udt, CInt(LOF(20) \ Len(udt)) + 1)
+        FileClose(20)
+    End Sub
+
+    Public Function Slips(ext As String) As List(Of utpShiDen)
+        Dim list As New List(Of utpShiDen)
+        Dim udt As New utpShiDen
+        FileOpen(20, Folder() & "ShiDen." & ext, OpenMode.Random, , , Len(udt))
+        For i = 1 To CInt(LOF(20) \ Len(udt))
+            FileGet(20, udt, i)
+            list.Add(udt)
+        Next
+        FileClose(20)
+        Return list
+    End Function
+
+    Public Function ReadSupplier(rec As Integer) As utpSTokui
+        Dim udt As New utpSTokui
+        FileOpen(20, Folder() & "STokui.dat", OpenMode.Random, , , Len(udt))
+        FileGet(20, udt, rec)
+        FileClose(20)
+        Return udt
+    End Function
+
+    ' Clears the data folder's record files and writes Settei.dat (tax 10 %, rounding by hasu).
+    Public Sub Fresh(Optional hasu As Short = 0)
+        For Each name In IO.Directory.GetFiles(Folder())
+            Dim ext = IO.Path.GetExtension(name).ToUpper()
+            If {".DAT", ".NEN", ".KEI", ".BAK", ".TMP", ".PRN"}.Contains(ext) OrElse IO.Path.GetFileName(name).StartsWith("ShiDen.0") Then IO.File.Delete(name)
+        Next
+        Dim settei As New utpSettei With {.srtHasu = hasu, .sngTax = 10, .strSKhi1 = "", .strSKhi2 = ""}
+        FileOpen(20, Folder() & "Settei.dat", OpenMode.Random, , , Len(settei))
+        FilePut(20, settei, 1)
+        FileClose(20)
+    End Sub
+
+End Module
