@@ -411,7 +411,7 @@ Public Class frmExcel03
         FileOpen(1, gDbTmp001 & "Tmp", OpenMode.Random, , , Len(gudtTemp))
         ' Pass 0 reads the Nen file and pass 1 the DAT file. Both add into the same Tmp records,
         ' so the Tmp file must not be reset between them.
-        FileOpen(4, gDbShiDen & "Nen", OpenMode.Random, , , Len(gudtShiDen))
+        FileOpen(4, gDbShiDen & "NEN", OpenMode.Random, , , Len(gudtShiDen))
         FileOpen(5, gDbShiDen & "KEI", OpenMode.Random, , , Len(gudtDenkei))
         blnGyo001 = mblnSyuKei001(0)
         ' mblnSyuKei001 returns True only when the user stopped. Every stop path and every error
@@ -505,7 +505,7 @@ Public Class frmExcel03
                 ' ============================================================================
                 intRow = 4
                 ' データファイル読込み準備
-                FileOpen(1, gDbTmp001 & "TMP", OpenMode.Random, , , Len(gudtTemp))
+                FileOpen(1, gDbTmp001 & "Tmp", OpenMode.Random, , , Len(gudtTemp))
                 FileOpen(2, gdbSTokui, OpenMode.Random, , , Len(gudtSTokui))
 
                 If gintSortKensu > 0 Then

@@ -161,9 +161,9 @@ Public Class frmKousin02
             FileOpen(3, gDbShiDen & "BAK", OpenMode.Output)
             FileClose()
             FileOpen(1, gDbShiDen & "NEN", OpenMode.Random, , , Len(gudtShiDen))
-            FileOpen(2, gDbTmp001 & "tmp", OpenMode.Random, , , Len(gudtTemp))
+            FileOpen(2, gDbTmp001 & "TMP", OpenMode.Random, , , Len(gudtTemp))
             FileOpen(3, gDbShiDen & "BAK", OpenMode.Random, , , Len(gudtShiDen))
-            FileOpen(4, gDbTmp002 & "tmp", OpenMode.Random, , , Len(gudtTemp))
+            FileOpen(4, gDbTmp002 & "TMP", OpenMode.Random, , , Len(gudtTemp))
             FileOpen(5, gDbShiDen & "KEI", OpenMode.Random, , , Len(gudtDenkei))
             If LOF(1) / Len(gudtShiDen) > 0 Then
                 pbrProg0.Maximum = LOF(1) / Len(gudtShiDen)
@@ -220,7 +220,7 @@ Public Class frmKousin02
             pbrProg0.Value = pbrProg0.Maximum
 
             '      計上欄一般更新作成（掛売）
-            FileOpen(1, gDbTmp001 & "tmp", OpenMode.Random, , , Len(gudtTemp))
+            FileOpen(1, gDbTmp001 & "TMP", OpenMode.Random, , , Len(gudtTemp))
             FileOpen(4, gdbSTokui, OpenMode.Random, , , Len(gudtSTokui))
             If LOF(1) / Len(gudtTemp) > 0 Then
                 pbrProg1.Maximum = LOF(1) / Len(gudtTemp)

@@ -407,7 +407,7 @@ Public Class frmMonita01
         ' display pass.
         FileClose()
         pbrProg0.Value = pbrProg0.Maximum
-        FileOpen(1, gDbTmp001 & "TMP", OpenMode.Random, , , Len(gudtShiDen))
+        FileOpen(1, gDbTmp001 & "Tmp", OpenMode.Random, , , Len(gudtShiDen))
         FileOpen(2, gdbSTokui, OpenMode.Random, , , Len(gudtSTokui))
         FileOpen(3, gDbShiDen & "KEI", OpenMode.Random, , , Len(gudtDenkei))
 

@@ -34,6 +34,7 @@ Public Class frmNyukin_h
         Dim i As Integer
 
         grdGrid.Enabled = False
+        grdGrid.AllowUserToAddRows = False
         grdGrid.RowCount = 10
         grdGrid.ColumnCount = 3
 
@@ -58,7 +59,6 @@ Public Class frmNyukin_h
         ' With no argument this closes every open file, not only file 14.
         FileClose()
 
-        grdGrid.AllowUserToAddRows = False
         grdGrid.ReadOnly = True
 
         grdGrid.Enabled = True

@@ -31,7 +31,7 @@ Module Ui
                 End Sub)
             thread.SetApartmentState(ApartmentState.STA)
             thread.Start()
-            If Not thread.Join(120000) Then Throw New TimeoutException("UI thread")
+            If Not thread.Join(20000) Then Throw New TimeoutException("UI thread")
             If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
         End SyncLock
     End Sub
@@ -48,38 +48,69 @@ Module Ui
         Loop
     End Sub
 
-    ' Opens a screen from the menu with its button and runs the script while it is shown.
-    Public Sub Screen(button As Button, script As Action)
+    ' Opens a modal screen (a menu button's PerformClick, a key) and runs the steps one by one
+    ' from a timer, so that the screen's own message loop runs between them (Mono moves the focus on
+    ' Tab only there). A step waits while a message box is open or the step before it still runs in
+    ' the same dialog; after the last step, the dialogs still open are closed.
+    Public Sub Screen(open As Action, ParamArray steps As Action())
+        Dim queue As New Queue(Of Action)(steps)
+        Dim running As New Stack(Of Integer)
         Dim failure As Exception = Nothing
-        Dim timer As New Windows.Forms.Timer With {.Interval = 300}
-        AddHandler timer.Tick,
+        Dim tick As Action = Nothing
+        ' A new timer for every tick: Mono fires no timer again while its Tick still runs.
+        Dim schedule As Action =
             Sub()
-                timer.Stop()
-                Try
-                    script()
-                Catch ex As Exception
-                    failure = ex
-                End Try
-                For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList()
-                    f.Close()
-                Next
+                Dim timer As New Windows.Forms.Timer With {.Interval = 400}
+                AddHandler timer.Tick,
+                    Sub()
+                        timer.Dispose()
+                        tick()
+                    End Sub
+                timer.Start()
             End Sub
-        timer.Start()
-        button.PerformClick()
+        tick =
+            Sub()
+                Dim forms = Application.OpenForms.Cast(Of Form).ToList()
+                Dim depth = forms.Where(Function(x) x.Modal).Count()
+                If forms.Any(Function(x) x.GetType().Name = "MessageBoxForm") OrElse (running.Count > 0 AndAlso depth <= running.Peek()) Then
+                    schedule()
+                ElseIf queue.Count = 0 OrElse failure IsNot Nothing Then
+                    For Each f In Enumerable.Reverse(forms).Where(Function(x) x.Modal)
+                        f.Close()
+                    Next
+                Else
+                    Dim nextStep = queue.Dequeue()
+                    running.Push(depth)
+                    schedule()
+                    Try
+                        nextStep()
+                    Catch ex As Exception
+                        failure = ex
+                    Finally
+                        running.Pop()
+                    End Try
+                End If
+            End Sub
+        schedule()
+        open()
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub
 
-    Public Sub Keys(keys As String)
-        SendKeys.SendWait(keys)
-        Pump()
+    Public Sub Send(keys As String)
+        SendKeys.Send(keys)
+    End Sub
+
+    ' Presses a function key on the form as its KeyPreview sees it (Mono's SendKeys turns F-keys into
+    ' letters).
+    Public Sub Press(form As Form, key As System.Windows.Forms.Keys)
+        GetType(Form).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, {New KeyEventArgs(key)})
     End Sub
 
     ' Focuses the field, types the text and presses Enter.
     Public Sub Type(box As TextBox, text As String)
         box.Focus()
-        Pump(100)
         box.Text = text
-        Keys("{ENTER}")
+        Send("{ENTER}")
     End Sub
 
     ' Answers each message box that opens from now on, noting its text in Messages.
@@ -95,6 +126,13 @@ Module Ui
                 Next
             End Sub
         timer.Start()
+    End Sub
+
+    Public Sub Kubun(rec As Integer, name As String)
+        Dim udt As New utpKubun With {.strCode = CStr(rec), .strNa = name}
+        FileOpen(20, Folder() & "NKubun.dat", OpenMode.Random, , , Len(udt))
+        FilePut(20, udt, rec)
+        FileClose(20)
     End Sub
 
     Public Sub Supplier(rec As Integer, code As String, name As String, sime As String, kin1 As Double, Optional tax As Integer = 0, Optional kin2 As Double = 0)
