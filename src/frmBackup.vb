@@ -220,7 +220,7 @@ Err_Renamed:
     '　処理名：ファイルパスフォーカス取得
     '　説　明：バックアップ先にフォーカスがあたった時
     '*****************************************************************************
-    Private Sub txtInput_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInput.GotFocus
+    Private Sub txtInput_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInput.GotFocus, txtInput.TextChanged
         'ヘルプメッセージ
         lblHelpMsg.Text = "バックアップ先フォルダを指定して下さい。"
         If txtInput.Text = "" Then

@@ -247,7 +247,7 @@ ErrorHandler:
 
     End Sub
 
-    Private Sub txtInput_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInput.GotFocus
+    Private Sub txtInput_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInput.GotFocus, txtInput.TextChanged
         lblHelpMsg.Text = "バックアップ先フォルダを指定して下さい。"
         If txtInput.Text = "" Then
             btnF3.Visible = False

@@ -114,13 +114,14 @@ Module Ui
     End Sub
 
     ' Answers each message box that opens from now on, noting its text in Messages.
-    Public Sub Answer(result As DialogResult)
+    Public Sub Answer(result As DialogResult, Optional log As String = Nothing)
         Dim timer As New Windows.Forms.Timer With {.Interval = 200}
         AddHandler timer.Tick,
             Sub()
                 For Each f In Application.OpenForms.Cast(Of Form).ToList()
                     If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
                         Messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)))
+                        If log IsNot Nothing Then IO.File.AppendAllText(log, Messages.Last() & vbLf)
                         f.DialogResult = result
                     End If
                 Next
