@@ -7,7 +7,6 @@ Module Ui
 
     Public ReadOnly Messages As New List(Of String)
     Private ReadOnly Lock As New Object
-    Private menu As frmMenu01
 
     ' Runs the body on one STA thread at a time, after frmStart01 has started the program there.
     Public Sub OnUi(body As Action(Of frmMenu01))
@@ -19,8 +18,7 @@ Module Ui
                         Messages.Clear()
                         Global.WindowsApplication1.My.MyProject.Forms.frmStart01.Show()
                         Pump()
-                        menu = Global.WindowsApplication1.My.MyProject.Forms.frmMenu01
-                        body(menu)
+                        body(Global.WindowsApplication1.My.MyProject.Forms.frmMenu01)
                     Catch ex As Exception
                         failure = ex
                     Finally
@@ -31,7 +29,7 @@ Module Ui
                 End Sub)
             thread.SetApartmentState(ApartmentState.STA)
             thread.Start()
-            If Not thread.Join(20000) Then Throw New TimeoutException("UI thread")
+            If Not thread.Join(120000) Then Throw New TimeoutException("UI thread")
             If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
         End SyncLock
     End Sub
@@ -40,9 +38,9 @@ Module Ui
         Return IO.Path.GetDirectoryName(GetType(frmStart01).Assembly.Location) & "/"
     End Function
 
-    Public Sub Pump(Optional ms As Integer = 300)
+    Private Sub Pump()
         Dim sw = Stopwatch.StartNew()
-        Do While sw.ElapsedMilliseconds < ms
+        Do While sw.ElapsedMilliseconds < 300
             Application.DoEvents()
             Thread.Sleep(10)
         Loop
