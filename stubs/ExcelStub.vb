@@ -13,7 +13,6 @@ Namespace Microsoft.Office.Interop.Excel
     Public Enum XlCalculation
         xlCalculationAutomatic = -4105
         xlCalculationManual = -4135
-        xlCalculationSemiautomatic = 2
     End Enum
 
     <ProgId("Excel.Application"), ComVisible(True)>
@@ -34,10 +33,7 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
-        Public Property Visible As Boolean
-            Get
-                Return Form IsNot Nothing AndAlso Form.Visible
-            End Get
+        Public WriteOnly Property Visible As Boolean
             Set(value As Boolean)
                 If value And Form Is Nothing Then
                     Form = New System.Windows.Forms.Form With {.Text = Path.GetFileName(Book.FullName), .Width = 800, .Height = 500}
@@ -55,18 +51,13 @@ Namespace Microsoft.Office.Interop.Excel
 
     Public Class Window
         Private ReadOnly App As Application
-        Private strCaption As String = ""
 
         Friend Sub New(app As Application)
             Me.App = app
         End Sub
 
-        Public Property Caption As String
-            Get
-                Return strCaption
-            End Get
+        Public WriteOnly Property Caption As String
             Set(value As String)
-                strCaption = value
                 If App.Form IsNot Nothing Then App.Form.Text = value
             End Set
         End Property
@@ -186,10 +177,7 @@ Namespace Microsoft.Office.Interop.Excel
         End Property
 
         ' Typed text is taken as Excel takes it: 'text, =formula, a number, or plain text.
-        Public Property Value As Object
-            Get
-                Return Cells.Value
-            End Get
+        Public WriteOnly Property Value As Object
             Set(value As Object)
                 Dim number As Double
                 Dim text = TryCast(value, String)
@@ -209,10 +197,7 @@ Namespace Microsoft.Office.Interop.Excel
             End Set
         End Property
 
-        Public Property NumberFormat As Object
-            Get
-                Return Cells.Style.Numberformat.Format
-            End Get
+        Public WriteOnly Property NumberFormat As Object
             Set(value As Object)
                 Cells.Style.Numberformat.Format = CStr(value)
             End Set

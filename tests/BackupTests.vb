@@ -1,9 +1,5 @@
 Public Class BackupTests
 
-    Private Shared Function Forms() As Global.WindowsApplication1.My.MyProject.MyForms
-        Return Global.WindowsApplication1.My.MyProject.Forms
-    End Function
-
     Private Shared Function NewFolder() As String
         Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), "bk" & Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(folder)

@@ -20,10 +20,6 @@ Public Class ExcelTests
         Ui.Slip("NEN", 1, 1, 20261025, "品物Ｚ", 1, 100)
     End Sub
 
-    Private Shared Function Forms() As Global.WindowsApplication1.My.MyProject.MyForms
-        Return Global.WindowsApplication1.My.MyProject.Forms
-    End Function
-
     Private Shared Sub PrintLedger(zeroSkipped As Boolean)
         Ui.OnUi(
             Sub(menu)

@@ -19,10 +19,6 @@ Public Class LedgerTests
         Return String.Join("|", Enumerable.Range(0, grid.ColumnCount).Select(Function(c) CStr(grid(c, r).Value)))
     End Function
 
-    Private Shared Function Forms() As Global.WindowsApplication1.My.MyProject.MyForms
-        Return Global.WindowsApplication1.My.MyProject.Forms
-    End Function
-
     <Fact>
     Public Sub MonitorShowsLedgerUpToDate()
         MakeData()

@@ -16,9 +16,9 @@ Module Ui
                 Sub()
                     Try
                         Messages.Clear()
-                        Global.WindowsApplication1.My.MyProject.Forms.frmStart01.Show()
+                        Forms.frmStart01.Show()
                         Pump()
-                        body(Global.WindowsApplication1.My.MyProject.Forms.frmMenu01)
+                        body(Forms.frmMenu01)
                     Catch ex As Exception
                         failure = ex
                     Finally
@@ -33,6 +33,11 @@ Module Ui
             If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
         End SyncLock
     End Sub
+
+    ' The program's default form instances (My.Forms) on this thread.
+    Public Function Forms() As Global.WindowsApplication1.My.MyProject.MyForms
+        Return Global.WindowsApplication1.My.MyProject.Forms
+    End Function
 
     Public Function Folder() As String
         Return IO.Path.GetDirectoryName(GetType(frmStart01).Assembly.Location) & "/"
