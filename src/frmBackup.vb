@@ -223,7 +223,7 @@ Err_Renamed:
     Private Sub txtInput_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInput.GotFocus, txtInput.TextChanged
         'ヘルプメッセージ
         lblHelpMsg.Text = "バックアップ先フォルダを指定して下さい。"
-        If txtInput.Text = "" Then
+        If Trim(txtInput.Text) = "" Then
             btnF3.Visible = False
         Else
             btnF3.Visible = True

@@ -137,6 +137,8 @@ Public Class frmRestore
             End If
             strDir = Dir()
         Loop
+        '読込フォルダにファイルが無ければ（フォルダが無い時も）復元しない
+        If intHDNo = 0 Then GoTo ErrorHandler
 
         strErrMsg = "クライアント側ファイル名の取得ができません。"
 
@@ -172,9 +174,42 @@ Public Class frmRestore
             For intHD = 1 To intHDNo               '書込先で処理
                 pbrProg.Value = intHD
                 blnFind = False
+                '不要ファイルのコピー抑止チェック（上書きするファイルも同じ）
+                blnKD = False
+                If UCase(Strings.Left(strHDName(intHD), 4)) = "仕入業務" Then
+                    blnKD = True
+                End If
+                If UCase(Strings.Right(strHDName(intHD), 3)) = "EXE" Then
+                    blnKD = True
+                End If
+                If UCase(Strings.Right(strHDName(intHD), 3)) = "TMP" Then
+                    blnKD = True
+                End If
+                If UCase(Strings.Right(strHDName(intHD), 3)) = "BAK" Then
+                    blnKD = True
+                End If
+                If UCase(Strings.Right(strHDName(intHD), 3)) = "CHK" Then
+                    blnKD = True
+                End If
+                If UCase(Strings.Right(strHDName(intHD), 3)) = "INI" Then
+                    blnKD = True
+                End If
+                If UCase(Strings.Right(strHDName(intHD), 11)) = "APPLICATION" Then
+                    blnKD = True
+                End If
+                If UCase(Strings.Right(strHDName(intHD), 6)) = "CONFIG" Then
+                    blnKD = True
+                End If
+                If UCase(Strings.Right(strHDName(intHD), 8)) = "MANIFEST" Then
+                    blnKD = True
+                End If
+                If UCase(Strings.Right(strHDName(intHD), 3)) = "PDB" Then
+                    blnKD = True
+                End If
+
                 For intFil = 1 To intFDNo
                     If strHDName(intHD) = strFDName(intFil) Then
-                        If dtHDDate(intHD) <> dtFDDate(intFil) Then
+                        If dtHDDate(intHD) <> dtFDDate(intFil) And blnKD = False Then
                             strFSDT = strPath & "\" & strHDName(intHD)
                             strFSFL = gstrMfd & "\" & strFDName(intFil)
                             FileCopy(strFSDT, strFSFL)
@@ -188,39 +223,6 @@ Public Class frmRestore
                 If blnFind = False Then
                     strFSDT = strPath & "\" & strHDName(intHD)
                     strFSFL = gstrMfd & "\" & strHDName(intHD)
-
-                    '不要ファイルのコピー抑止チェック
-                    blnKD = False
-                    If UCase(Strings.Left(strHDName(intHD), 4)) = "仕入業務" Then
-                        blnKD = True
-                    End If
-                    If UCase(Strings.Right(strHDName(intHD), 3)) = "EXE" Then
-                        blnKD = True
-                    End If
-                    If UCase(Strings.Right(strHDName(intHD), 3)) = "TMP" Then
-                        blnKD = True
-                    End If
-                    If UCase(Strings.Right(strHDName(intHD), 3)) = "BAK" Then
-                        blnKD = True
-                    End If
-                    If UCase(Strings.Right(strHDName(intHD), 3)) = "CHK" Then
-                        blnKD = True
-                    End If
-                    If UCase(Strings.Right(strHDName(intHD), 3)) = "INI" Then
-                        blnKD = True
-                    End If
-                    If UCase(Strings.Right(strHDName(intHD), 11)) = "APPLICATION" Then
-                        blnKD = True
-                    End If
-                    If UCase(Strings.Right(strHDName(intHD), 6)) = "CONFIG" Then
-                        blnKD = True
-                    End If
-                    If UCase(Strings.Right(strHDName(intHD), 8)) = "MANIFEST" Then
-                        blnKD = True
-                    End If
-                    If UCase(Strings.Right(strHDName(intHD), 3)) = "PDB" Then
-                        blnKD = True
-                    End If
 
                     If blnKD = False Then
                         FileCopy(strFSDT, strFSFL)
@@ -242,6 +244,7 @@ ErrorHandler:
         '作業中止後のMsg・起動復元
         btnF1.Visible = True
         btnF5.Visible = True
+        txtInput.Enabled = True
         txtInput.Focus()
 
 
@@ -249,7 +252,7 @@ ErrorHandler:
 
     Private Sub txtInput_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInput.GotFocus, txtInput.TextChanged
         lblHelpMsg.Text = "バックアップ先フォルダを指定して下さい。"
-        If txtInput.Text = "" Then
+        If Trim(txtInput.Text) = "" Then
             btnF3.Visible = False
         Else
             btnF3.Visible = True

@@ -23,6 +23,7 @@ Public Class BackupTests
                 Ui.Screen(AddressOf menu.btnBackup.PerformClick,
                     Sub()
                         f = Forms.frmBackup
+                        f.txtInput.Text = "   "
                         Assert.False(f.btnF3.Visible)
                         f.txtInput.Text = folder
                     End Sub,
@@ -66,7 +67,20 @@ Public Class BackupTests
     End Sub
 
     ' The restore ends the program, so it runs in a child process: this test again, told the
-    ' backup folder through RESTORE_FOLDER.
+    ' backup folder through RESTORE_FOLDER. It gives the messages the child saw.
+    Private Shared Function Restore(folder As String) As String
+        Dim log = Ui.Folder() & "restore.log"
+        IO.File.Delete(log)
+        Dim args = Environment.GetCommandLineArgs()
+        Dim start As New ProcessStartInfo(Process.GetCurrentProcess().MainModule.FileName, """" & args(0) & """ Tests.dll -noshadow -method Tests.BackupTests.RestoreBringsBackupBackAndEnds") With {.UseShellExecute = False, .WorkingDirectory = Ui.Folder(), .RedirectStandardOutput = True}
+        start.EnvironmentVariables("RESTORE_FOLDER") = folder
+        Using p = Process.Start(start)
+            p.StandardOutput.ReadToEnd()
+            Assert.True(p.WaitForExit(60000))
+        End Using
+        Return IO.File.ReadAllText(log)
+    End Function
+
     <Fact>
     Public Sub RestoreBringsBackupBackAndEnds()
         Dim child = Environment.GetEnvironmentVariable("RESTORE_FOLDER")
@@ -81,29 +95,27 @@ Public Class BackupTests
                             f.txtInput.Text = child
                         End Sub,
                         Sub()
-                            Ui.Answer(DialogResult.OK, child & "/messages.log")
+                            Ui.Answer(DialogResult.OK, Ui.Folder() & "restore.log")
                             Ui.Press(f, Keys.F3)
                         End Sub)
                 End Sub)
             Return
         End If
         MakeData()
+        ' A folder that isn't there restores nothing and says so; the program goes on.
+        Assert.Equal("指定したフォルダにバックアップデータを復元します。" & vbLf & "サーバー側ファイル名の取得ができません。" & vbCrLf & vbCrLf & "同期処理を中止します。" & vbLf, Restore(IO.Path.Combine(IO.Path.GetTempPath(), "missing" & Guid.NewGuid().ToString("N"))))
         Dim folder = NewFolder()
         IO.File.WriteAllText(folder & "/STokui.dat", "restored")
         IO.File.SetLastWriteTime(folder & "/STokui.dat", New Date(2020, 1, 1))
+        IO.File.WriteAllText(folder & "/a.INI", "restored")
+        IO.File.SetLastWriteTime(folder & "/a.INI", New Date(2020, 1, 1))
         For Each name In {"NKubun.dat", "x.pdb", "y.exe.config", "z.manifest", "w.application", "仕入業務a.txt", "c.INI"}
             IO.File.WriteAllText(folder & "/" & name, name)
         Next
-        Dim args = Environment.GetCommandLineArgs()
-        Dim start As New ProcessStartInfo(Process.GetCurrentProcess().MainModule.FileName, """" & args(0) & """ Tests.dll -noshadow -method Tests.BackupTests.RestoreBringsBackupBackAndEnds") With {.UseShellExecute = False, .WorkingDirectory = Ui.Folder(), .RedirectStandardOutput = True}
-        start.EnvironmentVariables("RESTORE_FOLDER") = folder
-        Using p = Process.Start(start)
-            p.StandardOutput.ReadToEnd()
-            Assert.True(p.WaitForExit(60000))
-        End Using
-        Assert.Equal({"指定したフォルダにバックアップデータを復元します。", "正常に処理されました。一旦システムを終了します。", ""}, IO.File.ReadAllText(folder & "/messages.log").Split(vbLf))
+        Assert.Equal("指定したフォルダにバックアップデータを復元します。" & vbLf & "正常に処理されました。一旦システムを終了します。" & vbLf, Restore(folder))
         Assert.Equal("restored", IO.File.ReadAllText(Ui.Folder() & "STokui.dat"))
         Assert.Equal("NKubun.dat", IO.File.ReadAllText(Ui.Folder() & "NKubun.dat"))
+        Assert.Equal("skip", IO.File.ReadAllText(Ui.Folder() & "a.INI"))
         For Each name In {"x.pdb", "y.exe.config", "z.manifest", "w.application", "仕入業務a.txt", "c.INI"}
             Assert.False(IO.File.Exists(Ui.Folder() & name), name)
         Next
