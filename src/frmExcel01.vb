@@ -209,8 +209,8 @@ Public Class frmExcel01
 
     Private Sub btnF3_Click(sender As Object, e As EventArgs) Handles btnF3.Click
 
-        ' Any runtime error lands at Err_010 and shows strWorkMsg. Unless a cancel has replaced
-        ' it, that is the default message.
+        ' Any runtime error lands at Err_010 and shows its own description; a cancel shows
+        ' strWorkMsg.
         On Error GoTo Err_010
 
         Dim i As Integer
@@ -678,12 +678,15 @@ Public Class frmExcel01
 Err_010:
 
         FileClose()
+        If Err.Number <> 0 Then strWorkMsg = Err.Description
         MsgBox(strWorkMsg, MsgBoxStyle.Critical)
 
-        'エクセル終了
-        xlsapp01.DisplayAlerts = False
-        xlsbook01.Close()
-        xlsapp01.Application.Quit()
+        'エクセル終了（起動していれば）
+        If xlsapp01 IsNot Nothing Then
+            xlsapp01.DisplayAlerts = False
+            If xlsbook01 IsNot Nothing Then xlsbook01.Close()
+            xlsapp01.Application.Quit()
+        End If
         xlsbook01 = Nothing : xlssheet01 = Nothing : xlsapp01 = Nothing
         '
 

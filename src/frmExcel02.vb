@@ -501,7 +501,7 @@ Public Class frmExcel02
         End If
 
         '合計欄を追加
-        If intL > 5 Then
+        If intL > 4 Then
             intL = intL + 1
             objSheet.Range("B" & intL).Value = "'合計"  '合計欄
             For intI = 3 To 8
@@ -575,12 +575,12 @@ Public Class frmExcel02
         Exit Sub
 VB_Error:
         FileClose()
+        If Err.Number <> 0 Then strMsg1 = Err.Description
         MsgBox(strMsg1, vbCritical)
-        ' strMsg1 changes only when the user stops the run, so Excel is closed here only then. For
-        ' any other error the message keeps its first text and Excel is not touched.
-        If strMsg1 <> "既にＥＸＣＥＬが起動しています。" Then
+        ' Whenever Excel was started, it is closed here without saving and quit.
+        If objEXCEL IsNot Nothing Then
             objEXCEL.DisplayAlerts = False
-            objBook.Close()
+            If objBook IsNot Nothing Then objBook.Close()
             objEXCEL.Application.Quit()
             objBook = Nothing
             objSheet = Nothing

@@ -551,7 +551,7 @@ Public Class frmExcel03
                 ' ============================================================================
                 '       合計行を作る
                 ' ============================================================================
-                If intRow > 5 Then
+                If intRow > 4 Then
                     intRow = intRow + 1
                     xlSheet.Range("B" & intRow).Value = "'合計"
                     For intI = 3 To 8
@@ -621,13 +621,13 @@ Public Class frmExcel03
 ErrPrc:
         FileClose()
 
+        If Err.Number <> 0 Then strMessage = Err.Description
         MsgBox(strMessage, MsgBoxStyle.Critical)
 
-        ' strMessage leaves its first text only when the user stops. So Excel is closed without
-        ' saving and quit only after a stop.
-        If strMessage <> "既にＥＸＣＥＬが起動しています。" Then
+        ' Whenever Excel was started, it is closed here without saving and quit.
+        If xlApp IsNot Nothing Then
             xlApp.DisplayAlerts = False
-            xlBook.Close()
+            If xlBook IsNot Nothing Then xlBook.Close()
             xlApp.Application.Quit()
             xlBook = Nothing
             xlSheet = Nothing

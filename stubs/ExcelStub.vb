@@ -85,6 +85,7 @@ Namespace Microsoft.Office.Interop.Excel
         Friend Sub New(app As Application, filename As String)
             Me.App = app
             FullName = Path.GetFullPath(filename)
+            If Not File.Exists(FullName) Then Throw New FileNotFoundException("'" & FullName & "' が見つかりません。", FullName)
             Package = New ExcelPackage(New FileInfo(FullName))
         End Sub
 

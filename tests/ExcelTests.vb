@@ -183,32 +183,41 @@ Public Class ExcelTests
                       "|合計|2400|1400|1000|2600|0|3600"}, Sheet("仕入先集計表.xlsx"))
     End Sub
 
-    ' A missing template gives the form's message, starts no Excel and leaves the form usable.
+    ' A missing template gives the error's own message and leaves the form
+    ' usable: the purchase list fails on the copy, before Excel starts; the ledger print when Excel
+    ' opens the template.
     <Fact>
     Public Sub MissingTemplateGivesMessage()
         MakeData()
-        Dim template = Ui.Folder() & "仕入一覧Tmp.xlsx"
-        IO.File.Move(template, template & ".away")
+        For Each template In {"仕入一覧Tmp.xlsx", "仕入台帳Tmp.xlsx"}
+            IO.File.Move(Ui.Folder() & template, Ui.Folder() & template & ".away")
+        Next
         Try
             Ui.OnUi(
                 Sub(menu)
-                    Dim f As frmExcel02 = Nothing
-                    Ui.Screen(AddressOf menu.btnExcel02.PerformClick,
-                        Sub()
-                            f = Forms.frmExcel02
-                            Ui.Type(f.txtInput2, "261215")
-                        End Sub,
-                        Sub()
-                            Ui.Answer(DialogResult.OK)
-                            Ui.Press(f, Keys.F3)
-                            Assert.Equal("終了(F1)", f.btnF1.Text)
-                            Assert.True(f.txtInput0.Enabled)
-                            Assert.Equal(1, Application.OpenForms.Cast(Of Form).Count(Function(x) x.Modal))
-                        End Sub)
-                    Assert.Equal({"既にＥＸＣＥＬが起動しています。"}, Ui.Messages)
+                    For Each button In {menu.btnExcel02, menu.btnExcel01}
+                        Dim f As Form = Nothing
+                        Ui.Screen(AddressOf button.PerformClick,
+                            Sub()
+                                f = Application.OpenForms.Cast(Of Form).Last()
+                                Ui.Type(f.Controls.Find("txtInput2", True)(0), "261215")
+                            End Sub,
+                            Sub()
+                                Ui.Answer(DialogResult.OK)
+                                Ui.Press(f, Keys.F3)
+                                Assert.Equal("終了(F1)", f.Controls.Find("btnF1", True)(0).Text)
+                                Assert.True(f.Controls.Find("txtInput0", True)(0).Enabled)
+                                Assert.Equal(1, Application.OpenForms.Cast(Of Form).Count(Function(x) x.Modal))
+                            End Sub)
+                    Next
+                    Assert.Equal(2, Ui.Messages.Count)
+                    Assert.Contains("仕入一覧Tmp.xlsx", Ui.Messages(0))
+                    Assert.Contains("仕入台帳Tmp.xlsx", Ui.Messages(1))
                 End Sub)
         Finally
-            IO.File.Move(template & ".away", template)
+            For Each template In {"仕入一覧Tmp.xlsx", "仕入台帳Tmp.xlsx"}
+                IO.File.Move(Ui.Folder() & template & ".away", Ui.Folder() & template)
+            Next
         End Try
     End Sub
 
