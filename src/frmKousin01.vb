@@ -451,12 +451,12 @@ Public Class frmKousin01
                 lngTmp = lngTmp + 1
                 FileGet(1, gudtShiDen, lngTmp)
                 blnToiri = False
-                If gudtShiDen.intTokui = 0 Or gudtShiDen.intSeikyu = 0 Then blnToiri = True
-                ' Records skipped here are not rewritten to DAT. They remain only in BAK.
+                ' Empty records skipped here are not rewritten to DAT. They remain only in BAK.
                 If Trim(gudtShiDen.strTeki) = "" And gudtShiDen.sngSuryo = 0 And gudtShiDen.dblUtanka = 0 Then blnToiri = True
                 If blnToiri = False Then
                     '締日を過ぎており、請求と課税計上のレコードは、繰越処理済とする。
-                    If gudtShiDen.intHi1 > mintDate Then
+                    ' Records with no supplier or billing target yet were not totalled, so they stay in DAT too.
+                    If gudtShiDen.intHi1 > mintDate Or gudtShiDen.intTokui = 0 Or gudtShiDen.intSeikyu = 0 Then
                         '繰越ファイルへ書き込む
                         j = LOF(2) / Len(gudtShiDen) + 1
                         FilePut(2, gudtShiDen, j)
@@ -535,7 +535,7 @@ Public Class frmKousin01
         FileClose()
 
         '設定ファイル書き込み（前回処理締め日付）
-        gudtSettei.strSKhi1 = Trim(txtInput2.Text)
+        gudtSettei.strSKhi1 = gstrDate6(mintDate)
         FileOpen(14, gDbSettei, OpenMode.Random, , , Len(gudtSettei))
         FilePut(14, gudtSettei, 1)
         FileClose()

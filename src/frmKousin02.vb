@@ -274,7 +274,7 @@ Public Class frmKousin02
             FileClose()
 
             ' The date is saved only after NEN has been rewritten.
-            gudtSettei.strSKhi2 = Trim(txtInput0.Text)
+            gudtSettei.strSKhi2 = gstrDate6(mintDate)
             FileOpen(14, gDbSettei, OpenMode.Random, , , Len(gudtSettei))
             FilePut(14, gudtSettei, 1)
             FileClose()

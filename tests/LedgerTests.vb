@@ -115,6 +115,7 @@ Public Class LedgerTests
     <Fact>
     Public Sub PaymentScheduleUpdateClosesSuppliersOfTheDay()
         MakeData()
+        Ui.Slip("DAT", 0, 0, 20261205, "品物Ｈ", 1, 50)
         Ui.OnUi(
             Sub(menu)
                 Dim f As frmKousin01 = Nothing
@@ -135,12 +136,12 @@ Public Class LedgerTests
         Assert.Equal(2030, Ui.ReadSupplier(1).dblKin1)
         Assert.Equal(830, Ui.ReadSupplier(2).dblKin1)
         Assert.Equal(0, Ui.ReadSupplier(3).dblKin1)
-        Assert.Equal({"品物Ｄ", "品物Ｅ"}, Ui.Slips("DAT").Select(Function(s) Trim(s.strTeki)))
+        Assert.Equal({"品物Ｄ", "品物Ｅ", "品物Ｈ"}, Ui.Slips("DAT").Select(Function(s) Trim(s.strTeki)))
         Assert.Equal({"品物Ａ", "品物Ｂ", "振込", "品物Ｃ"}, Ui.Slips("026").Select(Function(s) Trim(s.strTeki)))
         Assert.Equal({"品物Ａ", "品物Ｂ", "振込", "品物Ｃ", "消費税", "消費税"}, Ui.Slips("NEN").Select(Function(s) Trim(s.strTeki)))
         Assert.Equal({130.0, 30.0}, Ui.Slips("NEN").Skip(4).Select(Function(s) s.dblUtanka))
         Assert.Equal(20261215, Ui.Slips("NEN")(5).intHi1)
-        Assert.Equal(6, Ui.Slips("BAK").Count)
+        Assert.Equal(7, Ui.Slips("BAK").Count)
         Ui.OnUi(Sub(menu) Ui.Screen(AddressOf menu.btnKousin01.PerformClick, Sub() Assert.Equal("26/12/15", Forms.frmKousin01.lblKosinHi.Text)))
     End Sub
 
