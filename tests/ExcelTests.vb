@@ -183,13 +183,13 @@ Public Class ExcelTests
                       "|合計|2400|1400|1000|2600|0|3600"}, Sheet("仕入先集計表.xlsx"))
     End Sub
 
-    ' A missing template gives the error's own message and leaves the form
-    ' usable: the purchase list fails on the copy, before Excel starts; the ledger print when Excel
-    ' opens the template.
+    ' A missing template gives the error's own message and leaves the form usable: the purchase
+    ' list fails on the copy, before Excel starts; the ledger print when Excel opens the template.
     <Fact>
     Public Sub MissingTemplateGivesMessage()
         MakeData()
-        For Each template In {"仕入一覧Tmp.xlsx", "仕入台帳Tmp.xlsx"}
+        Dim templates = {"仕入一覧Tmp.xlsx", "仕入台帳Tmp.xlsx"}
+        For Each template In templates
             IO.File.Move(Ui.Folder() & template, Ui.Folder() & template & ".away")
         Next
         Try
@@ -211,11 +211,11 @@ Public Class ExcelTests
                             End Sub)
                     Next
                     Assert.Equal(2, Ui.Messages.Count)
-                    Assert.Contains("仕入一覧Tmp.xlsx", Ui.Messages(0))
-                    Assert.Contains("仕入台帳Tmp.xlsx", Ui.Messages(1))
+                    Assert.Contains(templates(0), Ui.Messages(0))
+                    Assert.Contains(templates(1), Ui.Messages(1))
                 End Sub)
         Finally
-            For Each template In {"仕入一覧Tmp.xlsx", "仕入台帳Tmp.xlsx"}
+            For Each template In templates
                 IO.File.Move(Ui.Folder() & template & ".away", Ui.Folder() & template)
             Next
         End Try
