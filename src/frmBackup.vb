@@ -70,7 +70,7 @@ Public Class frmBackup
     '*****************************************************************************
     Private Sub btnF3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnF3.Click
 
-        On Error GoTo Err_Renamed
+        On Error GoTo ErrorHandler
 
         If MsgBox("指定したフォルダにデータをバックアップします。", MsgBoxStyle.OkCancel, "データバックアップ") = MsgBoxResult.Cancel Then
             Exit Sub
@@ -84,7 +84,7 @@ Public Class frmBackup
         Dim OverWriteFileName() As Boolean
         Dim LastUpdate1() As String
         Dim LastUpdate2() As String
-        Dim blnFound, fntCheck As Boolean
+        Dim blnFound, blnCheck As Boolean
         Dim strErrMSG As String
         Dim strInput As String = Trim(txtInput.Text)
 
@@ -173,27 +173,27 @@ Public Class frmBackup
                 If blnFound = False Then
                     strf1 = gstrMfd & "\" & filename1(ii)
                     strf2 = strInput & "\" & filename1(ii)
-                    fntCheck = False
+                    blnCheck = False
                     'コピー対象外のファイル判定
                     If UCase(Microsoft.VisualBasic.Left(filename1(ii), 4)) = "仕入業務" Then
-                        fntCheck = True
+                        blnCheck = True
                     End If
                     If UCase(Microsoft.VisualBasic.Right(filename1(ii), 3)) = "EXE" Then
-                        fntCheck = True
+                        blnCheck = True
                     End If
                     If UCase(Microsoft.VisualBasic.Right(filename1(ii), 3)) = "TMP" Then
-                        fntCheck = True
+                        blnCheck = True
                     End If
                     If UCase(Microsoft.VisualBasic.Right(filename1(ii), 3)) = "BAK" Then
-                        fntCheck = True
+                        blnCheck = True
                     End If
                     If UCase(Microsoft.VisualBasic.Right(filename1(ii), 3)) = "CHK" Then
-                        fntCheck = True
+                        blnCheck = True
                     End If
                     If UCase(Microsoft.VisualBasic.Right(filename1(ii), 3)) = "INI" Then
-                        fntCheck = True
+                        blnCheck = True
                     End If
-                    If fntCheck = False Then
+                    If blnCheck = False Then
                         FileCopy(strf1, strf2)
                     End If
                 End If
@@ -206,7 +206,7 @@ Public Class frmBackup
         Me.Dispose()
         Exit Sub
 
-Err_Renamed:
+ErrorHandler:
         MsgBox(strErrMSG & vbCrLf & vbCrLf & "同期処理を中止します。", MsgBoxStyle.OkOnly, "エラーメッセージ")
         'クローズ処理
         FileClose()

@@ -30,7 +30,7 @@ Partial Class frmExcel02
         Me.btnF3 = New System.Windows.Forms.Button
         Me.lblLabel2 = New System.Windows.Forms.Label
         Me.txtInput2 = New System.Windows.Forms.TextBox
-        Me.lblLael3 = New System.Windows.Forms.Label
+        Me.lblLabel3 = New System.Windows.Forms.Label
         Me.txtInput3 = New System.Windows.Forms.TextBox
         Me.Label2 = New System.Windows.Forms.Label
         Me.Label3 = New System.Windows.Forms.Label
@@ -175,17 +175,17 @@ Partial Class frmExcel02
         Me.txtInput2.Size = New System.Drawing.Size(79, 22)
         Me.txtInput2.TabIndex = 2
         '
-        'lblLael3
+        'lblLabel3
         '
-        Me.lblLael3.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.lblLael3.Font = New System.Drawing.Font("ＭＳ Ｐゴシック", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.lblLael3.Location = New System.Drawing.Point(11, 89)
-        Me.lblLael3.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
-        Me.lblLael3.Name = "lblLael3"
-        Me.lblLael3.Size = New System.Drawing.Size(99, 22)
-        Me.lblLael3.TabIndex = 20
-        Me.lblLael3.Text = "締日"
-        Me.lblLael3.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.lblLabel3.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblLabel3.Font = New System.Drawing.Font("ＭＳ Ｐゴシック", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.lblLabel3.Location = New System.Drawing.Point(11, 89)
+        Me.lblLabel3.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
+        Me.lblLabel3.Name = "lblLabel3"
+        Me.lblLabel3.Size = New System.Drawing.Size(99, 22)
+        Me.lblLabel3.TabIndex = 20
+        Me.lblLabel3.Text = "締日"
+        Me.lblLabel3.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'txtInput3
         '
@@ -282,7 +282,7 @@ Partial Class frmExcel02
         Me.Controls.Add(Me.Label3)
         Me.Controls.Add(Me.Label2)
         Me.Controls.Add(Me.txtInput3)
-        Me.Controls.Add(Me.lblLael3)
+        Me.Controls.Add(Me.lblLabel3)
         Me.Controls.Add(Me.txtInput2)
         Me.Controls.Add(Me.lblLabel2)
         Me.Controls.Add(Me.btnF3)
@@ -320,7 +320,7 @@ Partial Class frmExcel02
     Friend WithEvents btnF3 As System.Windows.Forms.Button
     Friend WithEvents lblLabel2 As System.Windows.Forms.Label
     Friend WithEvents txtInput2 As System.Windows.Forms.TextBox
-    Friend WithEvents lblLael3 As System.Windows.Forms.Label
+    Friend WithEvents lblLabel3 As System.Windows.Forms.Label
     Friend WithEvents txtInput3 As System.Windows.Forms.TextBox
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents Label3 As System.Windows.Forms.Label

@@ -19,7 +19,7 @@ Public Class frmMonita01
 
     Private Sub frmMonita01_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim ii As Integer
-        Dim iNow As String
+        Dim strNow As String
 
         '//txtInputのインスタンスを作成して初期設定
         For ii = 0 To 1
@@ -50,9 +50,9 @@ Public Class frmMonita01
         grdGrid.AllowUserToAddRows = False
 
         mblnStop = False
-        iNow = Format(DateTime.Today, "yyyyMMdd")
+        strNow = Format(DateTime.Today, "yyyyMMdd")
         ' The date field starts at today in six-digit form, and mintDate is set from it.
-        txtInput1.Text = gstrDate6(CInt(iNow))
+        txtInput1.Text = gstrDate6(CInt(strNow))
         mintDate = gintDate6(txtInput1.Text)
 
     End Sub

@@ -1,6 +1,6 @@
 Public Class frmStart01
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmStart01_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
         ' Shown before the work below so the wait message appears while Load is still running.
         Show()
