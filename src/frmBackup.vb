@@ -7,7 +7,7 @@ Public Class frmBackup
     '　処理名：Ｆ３のBEEP音消し
     '*****************************************************************************
     Private Sub frmBackup_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
-        If e.KeyChar = Chr(&HD) Then
+        If e.KeyChar = Chr(Keys.Enter) Then
             e.Handled = True
         End If
     End Sub

@@ -268,9 +268,9 @@ Public Class frmExcel02
         ' reaches the error handler before Excel is started.
         FileCopy(strExcelPath, strExCopyPath)               'コピー作成（作成済みだと上書き）
         'オープン
-        objEXCEL = CType(CreateObject("Excel.Application"), Microsoft.Office.Interop.Excel.Application)
+        objEXCEL = CreateObject("Excel.Application")
         objBook = objEXCEL.Workbooks.Open(strExCopyPath)        'ブックオープン
-        objSheet = CType(objBook.Worksheets(1), Microsoft.Office.Interop.Excel.Worksheet)   'シートオブジェクト作成
+        objSheet = objBook.Worksheets(1)   'シートオブジェクト作成
 
         'アクティブシートのセルへ代入
         objEXCEL.EnableEvents = False

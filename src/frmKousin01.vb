@@ -176,7 +176,7 @@ Public Class frmKousin01
 
     Private Sub frmKousin01_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
         '改行文字(Enter)を無効にする
-        If e.KeyChar = Chr(13) Then e.Handled = True
+        If e.KeyChar = Chr(Keys.Enter) Then e.Handled = True
     End Sub
 
     Private Sub btnF1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnF1.Click

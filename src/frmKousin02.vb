@@ -87,7 +87,7 @@ Public Class frmKousin02
     Private Sub frmKousin02_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
         ' Enter is taken at form level through KeyPreview, so the character never reaches the text
         ' box.
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = Chr(Keys.Enter) Then
             e.Handled = True
         End If
     End Sub
@@ -115,9 +115,7 @@ Public Class frmKousin02
             Dim lngNew As Integer           'ファイル最終レコード
             Dim strTemp As String           'テンポラリファイル用
             Dim intRec As Integer
-            Dim sngHasu As Single
             Dim fltKin As Double            '金額計算保管
-            Dim dblZan7 As Double           '残高
 
             lblHelpMsg.Text = "処理中"
             btnF1.Visible = False

@@ -126,8 +126,6 @@ Public Class frmMonita01
 
     Private Sub mctlInput_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         'キーが押された時の処理
-        Dim Name_Renamed As String
-        Name_Renamed = CType(sender, TextBox).Name
 
         If e.KeyCode = Keys.Enter Then              'Enterキーの場合
             '入力領域を変えた時のみ中身をコピー
@@ -139,7 +137,7 @@ Public Class frmMonita01
                     If gintSTokui(Trim(txtInput0.Text)) = 0 Then
                         Exit Sub
                     Else
-                        mintTokui = CInt(gintSTokui(Trim(txtInput0.Text)))
+                        mintTokui = gintSTokui(Trim(txtInput0.Text))
                         txtInput0.Text = Trim(gudtSTokui.strCode)
                         lblTokui.Text = Trim(gudtSTokui.strNa)
                         mblnChangeInput = True
@@ -330,7 +328,7 @@ Public Class frmMonita01
                 i = i + 1
                 pbrProg0.Value = i
 
-                FileGet(4, gudtShiDen, CInt(i))
+                FileGet(4, gudtShiDen, i)
                 blnAdd = False
                 ' blnAdd is True when a slip is to be skipped. A slip is kept only if both
                 ' intTokui and intSeikyu are nonzero, intSeikyu equals the chosen supplier, and
