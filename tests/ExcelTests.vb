@@ -46,7 +46,7 @@ Public Class ExcelTests
         MakeData()
         Dim template = IO.File.ReadAllBytes(Ui.Folder() & "仕入台帳Tmp.xlsx")
         PrintLedger(False)
-        Dim pages = IO.File.ReadAllText(Ui.Folder() & "仕入台帳Tmp.prn").Split({vbFormFeed & vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+        Dim pages = PrintedPages()
         Assert.Equal(3, pages.Length)
         Assert.Equal(Lines(
             "仕入台帳||||||",
@@ -76,7 +76,7 @@ Public Class ExcelTests
     Public Sub LedgerPrintSkipsZeroBalanceWhenTicked()
         MakeData()
         PrintLedger(True)
-        Dim pages = IO.File.ReadAllText(Ui.Folder() & "仕入台帳Tmp.prn").Split({vbFormFeed & vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+        Dim pages = PrintedPages()
         Assert.Equal({"001", "002"}, pages.Select(Function(p) p.Split({vbCrLf}, StringSplitOptions.None)(1).Substring(0, 3)))
     End Sub
 
@@ -100,6 +100,11 @@ Public Class ExcelTests
                     Sub() Assert.True(f.btnF3.Visible))
             End Sub)
     End Sub
+
+    ' The ledger print's pages, as the Excel stand-in prints them.
+    Private Shared Function PrintedPages() As String()
+        Return IO.File.ReadAllText(Ui.Folder() & "仕入台帳Tmp.prn").Split({vbFormFeed & vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+    End Function
 
     Private Shared Function Lines(ParamArray rows As String()) As String
         Return String.Join(vbCrLf, rows).Replace("|", vbTab) & vbCrLf
